@@ -2,8 +2,12 @@ Public Class Form1
 
     Private Sub adminTestButton_Click(ByVal sender As System.Object, _
 ByVal e As System.EventArgs) Handles adminTestButton.Click
-        ' Nothing here catches the failure that a non-administrator gets.
-        ManipulateEventLog()
+        ' A non-administrator gets the failure as a message instead of a crash.
+        Try
+            ManipulateEventLog()
+        Catch ex As Exception When TypeOf ex Is System.Security.SecurityException OrElse TypeOf ex Is UnauthorizedAccessException
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub ManipulateEventLog()

@@ -22,6 +22,8 @@ Public Class Form1Tests
         If File.Exists(store) Then File.Delete(store)
     End Sub
 
+    Private Declare Function seteuid Lib "libc" (ByVal euid As Integer) As Integer
+
     Private Sub ClickAdminTest()
         CType(form.Controls("adminTestButton"), Button).PerformClick()
     End Sub
@@ -55,6 +57,28 @@ Public Class Form1Tests
         File.WriteAllText(store, "")
         Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", "local:" & Path.Combine(store, "log"))
         Assert.ThrowsAny(Of Exception)(AddressOf ClickAdminTest)
+        Assert.False(EventLog.SourceExists("Test"))
+    End Sub
+
+    <Fact>
+    Public Sub ClickWithoutRightsShowsTheFailureInsteadOfCrashing()
+        Directory.CreateDirectory(store)
+        Dim shown As String = Nothing
+        Using closer As New Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each box As Form In Application.OpenForms
+                                            If box IsNot form Then shown = box.Text : box.Close() : Exit For
+                                        Next
+                                    End Sub
+            closer.Start()
+            Assert.Equal(0, seteuid(65534))
+            Try
+                ClickAdminTest()
+            Finally
+                seteuid(0)
+            End Try
+        End Using
+        Assert.Equal("UAC", shown)
         Assert.False(EventLog.SourceExists("Test"))
     End Sub
 End Class
